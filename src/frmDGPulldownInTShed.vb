@@ -9,6 +9,11 @@ Public Class frmDGPulldownInTShed
     Private ThreadCount As Integer
     Private CloseMe As Boolean
 
+    Private Enum enumWhatLoc
+        Source
+        Dest
+    End Enum
+
 #Region " Frm Load "
 
     Private Sub frmDGPulldownBatchGui_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
