@@ -502,7 +502,7 @@ Public Class frmQuencInTShedArgs
                 svarg = sfd.FileName
                 ' The chosen folder is stored under "LastSaveLoc", and GetLastSaveLoc seeds the
                 ' next dialog from it.
-                GetXMLTShedConfig("LastSaveLoc", System.IO.Path.GetDirectoryName(svarg))
+                SetXMLTShedConfig("LastSaveLoc", System.IO.Path.GetDirectoryName(svarg))
                 txtDestFile.Text = svarg
             End If
         Catch ex As Exception
