@@ -104,6 +104,8 @@ Public Class ProcessDGPulldownBatch
                 iUpper = iNbrOfThreads - 1
             End If
 
+            ' The threads of an earlier batch are dropped, so a second batch starts new ones.
+            threadList.Clear()
             For i = iLower To iUpper
                 thread = New Thread(AddressOf Me.EncodeDGPulldownMedia)
                 threadList.Add(thread)
@@ -156,10 +158,11 @@ Public Class ProcessDGPulldownBatch
 
         Catch ex As Exception
 
-            ' Abort raises an exception in the worker. The rethrow happens only when KillThreads
-            ' did not set this flag.
+            ' Abort raises an exception in the worker. Only when KillThreads did not set this flag
+            ' is the error kept for GetErrorMsg, and this worker reports that it has stopped.
             If Not ThreadAbortedByUser Then
-                Throw New Exception(ex.Message & " - EncodeQuencMedia in class")
+                sErrorMsg = ex.Message & " - EncodeQuencMedia in class"
+                OnProcessFilesComplete(EventArgs.Empty)
             End If
 
         End Try
@@ -223,11 +226,11 @@ Public Class ProcessDGPulldownBatch
         Dim args As New StringBuilder
 
         ' The path is quoted because it may contain spaces. A typical line is "C:\v\a.m2v" -srcfps
-        ' 23.976 -destfps 29.97 -bff -o "D:\out\pulldown\a.m2v". CType formats the numbers with
-        ' the current culture's decimal separator.
+        ' 23.976 -destfps 29.97 -bff -o "D:\out\pulldown\a.m2v". The numbers are written with a
+        ' decimal point whatever the current culture.
         args.Append("""" & CurrRow("PathAndFileName") & """")
-        args.Append(" -srcfps " & CType(dSourceFPS, String))
-        args.Append(" -destfps " & CType(dDestFPS, String))
+        args.Append(" -srcfps " & dSourceFPS.ToString(Globalization.CultureInfo.InvariantCulture))
+        args.Append(" -destfps " & dDestFPS.ToString(Globalization.CultureInfo.InvariantCulture))
 
         Me.CheckTFFArgs(CurrRow, args)
         Me.CheckInPlaceArgs(CurrRow, args)
@@ -283,9 +286,13 @@ Public Class ProcessDGPulldownBatch
             'Kill all attached processes
             For i = 0 To procList.Count - 1
                 myProcess = procList(i)
-                If myProcess IsNot Nothing AndAlso Not myProcess.HasExited Then
-                    myProcess.Kill()
-                End If
+                ' A process that has not started or has just exited must not keep the others running.
+                Try
+                    If myProcess IsNot Nothing AndAlso Not myProcess.HasExited Then
+                        myProcess.Kill()
+                    End If
+                Catch ex As Exception
+                End Try
             Next
 
         Catch ex As Exception
@@ -369,6 +376,16 @@ Public Class ProcessDGPulldownBatch
         Set(ByVal Value As Boolean)
             blnInPlace = Value
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The error that stopped a worker, or Nothing when every worker ran to the end. Read it once
+    ''' ProcessFilesComplete has come from every worker.
+    ''' </summary>
+    Public ReadOnly Property GetErrorMsg() As String
+        Get
+            Return sErrorMsg
+        End Get
     End Property
 
     Protected Overridable Sub OnSingleFileComplete(ByVal e As EventArgs)

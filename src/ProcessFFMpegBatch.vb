@@ -91,6 +91,8 @@ Public Class ProcessFFMpegBatch
                 iUpper = iNbrOfThreads - 1
             End If
 
+            ' The threads of an earlier batch are dropped, so a second batch starts new ones.
+            threadList.Clear()
             For i = iLower To iUpper
                 thread = New Thread(AddressOf Me.EncodeFFMpegMedia)
                 threadList.Add(thread)
@@ -141,8 +143,11 @@ Public Class ProcessFFMpegBatch
 
         Catch ex As Exception
 
+            ' Any error but the abort of KillThreads is kept for GetErrorMsg, and this worker
+            ' reports that it has stopped.
             If Not ThreadAbortedByUser Then
-                Throw New Exception(ex.Message & " - EncodeFFMpegMedia in class")
+                sErrorMsg = ex.Message & " - EncodeFFMpegMedia in class"
+                OnProcessFilesComplete(EventArgs.Empty)
             End If
 
         End Try
@@ -241,12 +246,12 @@ Public Class ProcessFFMpegBatch
         End Select
         sFFMpegRegularNameLong = sDest & "\" & CurrRow("FileNameOnly")
 
-        ' When ExtensionInName is True, "a.mkv" becomes "a.mkv.ac3". Otherwise the last 4
-        ' characters are dropped, so "a.mkv" becomes "a.ac3".
+        ' When ExtensionInName is True, "a.mkv" becomes "a.mkv.ac3". Otherwise the extension is
+        ' dropped, so "a.mkv" becomes "a.ac3" and "a.flac" becomes "a.ac3".
         If audio.ExtensionInName Then
             sFFMpegRegularNameShort = sFFMpegRegularNameLong & newExten
         Else
-            sFFMpegRegularNameShort = Left(sFFMpegRegularNameLong, sFFMpegRegularNameLong.Length - 4) & newExten
+            sFFMpegRegularNameShort = sDest & "\" & Path.GetFileNameWithoutExtension(CurrRow("FileNameOnly")) & newExten
         End If
 
         ' -y overwrites an existing output without asking. Otherwise ffmpeg would wait for an
@@ -273,9 +278,13 @@ Public Class ProcessFFMpegBatch
             'Kill all attached processes
             For i = 0 To procList.Count - 1
                 myProcess = procList(i)
-                If myProcess IsNot Nothing AndAlso Not myProcess.HasExited Then
-                    myProcess.Kill()
-                End If
+                ' A process that has not started or has just exited must not keep the others running.
+                Try
+                    If myProcess IsNot Nothing AndAlso Not myProcess.HasExited Then
+                        myProcess.Kill()
+                    End If
+                Catch ex As Exception
+                End Try
             Next
 
         Catch ex As Exception
@@ -327,6 +336,16 @@ Public Class ProcessFFMpegBatch
         Set(ByVal Value As String)
             sDest = Value
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The error that stopped a worker, or Nothing when every worker ran to the end. Read it once
+    ''' ProcessFilesComplete has come from every worker.
+    ''' </summary>
+    Public ReadOnly Property GetErrorMsg() As String
+        Get
+            Return sErrorMsg
+        End Get
     End Property
 
     Protected Overridable Sub OnSingleFileComplete(ByVal e As EventArgs)

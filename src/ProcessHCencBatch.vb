@@ -141,10 +141,11 @@ Public Class ProcessHCencBatch
                 OnSingleFileComplete(EventArgs.Empty)
             Loop
         Catch ex As Exception
-            ' After KillThreads the abort lands here and is not wrapped. Any other error is
-            ' rethrown unhandled on this worker thread.
+            ' After KillThreads the abort lands here and is not wrapped. Any other error is kept
+            ' for GetErrorMsg, and this worker reports that it has stopped.
             If ThreadAbortedByUser = False Then
-                Throw New Exception(ex.Message & " - EncodeHCencMedia in class")
+                sErrorMsg = ex.Message & " - EncodeHCencMedia in class"
+                OnProcessFilesComplete(EventArgs.Empty)
             End If
         End Try
     End Sub
@@ -230,11 +231,15 @@ Public Class ProcessHCencBatch
             'Kill this set of processes. Be careful when I use THIS one
             For iter = 0 To procList.Count - 1
                 ffprocess = procList.Item(iter)
-                If Not ffprocess Is Nothing Then
-                    If ffprocess.HasExited = False Then
-                        ffprocess.Kill()
+                ' A process that has not started or has just exited must not keep the others running.
+                Try
+                    If Not ffprocess Is Nothing Then
+                        If ffprocess.HasExited = False Then
+                            ffprocess.Kill()
+                        End If
                     End If
-                End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
             'Don't throw an exception - should throw ThreadAbortException for successful aborts
@@ -288,6 +293,15 @@ Public Class ProcessHCencBatch
         Set(ByVal Value As String)
             sDest = Value
         End Set
+    End Property
+    ''' <summary>
+    ''' The error that stopped a worker, or Nothing when every worker ran to the end. Read it once
+    ''' ProcessFilesComplete has come from every worker.
+    ''' </summary>
+    Public ReadOnly Property GetErrorMsg() As String
+        Get
+            Return sErrorMsg
+        End Get
     End Property
 #End Region
 

@@ -137,10 +137,11 @@ Public Class ProcessMKVExtractBatch
                 OnSingleFileComplete(EventArgs.Empty)
             Loop
         Catch ex As Exception
-            ' An abort after KillThreads is not wrapped. Other errors are rethrown unhandled on
-            ' this worker thread.
+            ' An abort after KillThreads is not wrapped. Other errors are kept for GetErrorMsg,
+            ' and this worker reports that it has stopped.
             If ThreadAbortedByUser = False Then
-                Throw New Exception(ex.Message & " - EncodeQuencMedia in class")
+                sErrorMsg = ex.Message & " - EncodeQuencMedia in class"
+                OnProcessFilesComplete(EventArgs.Empty)
             End If
         End Try
     End Sub
@@ -316,11 +317,15 @@ Public Class ProcessMKVExtractBatch
             'Kill this set of processes. Be careful when I use THIS one
             For iter = 0 To procList.Count - 1
                 ffprocess = procList.Item(iter)
-                If Not ffprocess Is Nothing Then
-                    If ffprocess.HasExited = False Then
-                        ffprocess.Kill()
+                ' A process that has not started or has just exited must not keep the others running.
+                Try
+                    If Not ffprocess Is Nothing Then
+                        If ffprocess.HasExited = False Then
+                            ffprocess.Kill()
+                        End If
                     End If
-                End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
             'Don't throw an exception - should throw ThreadAbortException for successful aborts
@@ -369,6 +374,15 @@ Public Class ProcessMKVExtractBatch
         Set(ByVal Value As String)
             sDest = Value
         End Set
+    End Property
+    ''' <summary>
+    ''' The error that stopped a worker, or Nothing when every worker ran to the end. Read it once
+    ''' ProcessFilesComplete has come from every worker.
+    ''' </summary>
+    Public ReadOnly Property GetErrorMsg() As String
+        Get
+            Return sErrorMsg
+        End Get
     End Property
 #End Region
 

@@ -114,6 +114,8 @@ Public Class ProcessQuencBatch
 
             ' Both branches give the same result. For example, 4 threads gives indices 0 to 3.
             ' With 0 threads, iUpper is -1, so no thread is created and nothing is encoded.
+            ' The threads of an earlier batch are dropped, so a second batch starts new ones.
+            threadList.Clear()
             If iNbrOfThreads = 1 Then
                 iUpper = 0
             Else
@@ -179,9 +181,10 @@ Public Class ProcessQuencBatch
             End While
         Catch ex As Exception
             ' After KillThreads the abort exception ends the thread quietly. Any other exception
-            ' is rethrown on the worker thread, which ends the application.
+            ' is kept for GetErrorMsg, and this worker reports that it has stopped.
             If ThreadAbortedByUser = False Then
-                Throw New Exception(ex.Message + " - EncodeQuencMedia in class")
+                sErrorMsg = ex.Message + " - EncodeQuencMedia in class"
+                OnProcessFilesComplete(EventArgs.Empty)
             Else
                 Exit Sub
             End If
@@ -460,12 +463,15 @@ Public Class ProcessQuencBatch
             'Make sure all processes have stopped - I doubt this ever comes into play but its good to check
             For i As Integer = 0 To procList.Count - 1
                 proc = procList(i)
-                If proc IsNot Nothing Then
-                    If proc.HasExited = False Then
-                        proc.Kill()
+                ' A process that has not started or has just exited must not keep the others running.
+                Try
+                    If proc IsNot Nothing Then
+                        If proc.HasExited = False Then
+                            proc.Kill()
+                        End If
                     End If
-                End If
-
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
         End Try
@@ -526,6 +532,16 @@ Public Class ProcessQuencBatch
         Set(ByVal value As String)
             sQuencLoc = value
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The error that stopped a worker, or Nothing when every worker ran to the end. Read it once
+    ''' ProcessFilesComplete has come from every worker.
+    ''' </summary>
+    Public ReadOnly Property GetErrorMsg() As String
+        Get
+            Return sErrorMsg
+        End Get
     End Property
 
 #End Region

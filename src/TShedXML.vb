@@ -27,9 +27,9 @@ Public Class TShedXML
             ' containing "/" selects a deeper node.
             strXML = "/TShed/Forms-Config/" & FormName & "/FormText"
             xmlNode = xmlDoc.SelectSingleNode(strXML)
-            ' If the element is absent, SelectSingleNode returns Nothing and this line throws,
-            ' wrapped with the method name.
-            strdata = xmlNode.InnerText.ToString
+            ' If the element is absent, SelectSingleNode returns Nothing and strdata stays
+            ' Nothing, so the default is returned.
+            If xmlNode IsNot Nothing Then strdata = xmlNode.InnerText
 
             If strdata Is Nothing Then
                 strdata = [Default]
@@ -60,10 +60,10 @@ Public Class TShedXML
 
         Try
             xmlDoc.Load(Application.StartupPath & "\TShedConfig.xml")
-            ' Reads directly under TShed-Config. ConfigName must name an existing child element.
+            ' Reads directly under TShed-Config. An absent element gives the default.
             strXML = "/TShed/TShed-Config/" & ConfigName
             xmlNode = xmlDoc.SelectSingleNode(strXML)
-            strdata = xmlNode.InnerText.ToString
+            If xmlNode IsNot Nothing Then strdata = xmlNode.InnerText
 
             If strdata Is Nothing Then
                 strdata = [Default]
@@ -127,7 +127,7 @@ Public Class TShedXML
             ' Same lookup as GetXMLTShedConfigValue, but under the FrmQuencInTShed form section.
             strXML = "/TShed/Forms-Config/FrmQuencInTShed/" & ConfigName
             xmlNode = xmlDoc.SelectSingleNode(strXML)
-            strdata = xmlNode.InnerText.ToString
+            If xmlNode IsNot Nothing Then strdata = xmlNode.InnerText
 
             If strdata Is Nothing Then
                 strdata = [Default]
@@ -247,7 +247,7 @@ Public Class TShedXML
             xmlDoc.Load(Application.StartupPath & "\TShedConfig.xml")
             strXML = "/TShed/Forms-Config/FrmQuencInTShed/Args/" & ConfigName
             xmlNode = xmlDoc.SelectSingleNode(strXML)
-            strdata = xmlNode.InnerText.ToString
+            If xmlNode IsNot Nothing Then strdata = xmlNode.InnerText
 
             If strdata Is Nothing Then
                 strdata = [Default]
@@ -275,13 +275,13 @@ Public Class TShedXML
             xmlDoc.Load(Application.StartupPath & "\TShedConfig.xml")
             strXML = "/TShed/Forms-Config/FrmQuencInTShed/Args/" & ConfigName
             xmlNode = xmlDoc.SelectSingleNode(strXML)
-            strdata = xmlNode.InnerText
+            If xmlNode IsNot Nothing Then strdata = xmlNode.InnerText
 
-            If strdata Is Nothing Then
+            If String.IsNullOrEmpty(strdata) Then
                 Return [Default]
             Else
-                ' CInt throws on empty or non-numeric text. It rounds decimals to the nearest even
-                ' number, so "2.5" gives 2 and "3.5" gives 4.
+                ' CInt throws on non-numeric text. It rounds decimals to the nearest even number,
+                ' so "2.5" gives 2 and "3.5" gives 4.
                 Return CInt(strdata)
             End If
 
@@ -306,9 +306,9 @@ Public Class TShedXML
             xmlDoc.Load(Application.StartupPath & "\TShedConfig.xml")
             strXML = "/TShed/Forms-Config/FrmQuencInTShed/Args/" & ConfigName
             xmlNode = xmlDoc.SelectSingleNode(strXML)
-            strdata = xmlNode.InnerText
+            If xmlNode IsNot Nothing Then strdata = xmlNode.InnerText
 
-            If strdata Is Nothing Then
+            If String.IsNullOrEmpty(strdata) Then
                 Return [Default]
             Else
                 ' CBool accepts "True" or "False" in any case, and numeric text, where "0" is

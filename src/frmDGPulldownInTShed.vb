@@ -413,8 +413,7 @@ Public Class frmDGPulldownInTShed
     ''' the form and reports. Control updates go through Invoke so that they run on the UI thread.
     ''' </summary>
     Private Sub HandlesProcessFilesComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGPulldownBatch.ProcessFilesComplete
-        Me.ThreadCount -= 1
-        If Me.ThreadCount = 0 Then
+        If Threading.Interlocked.Decrement(Me.ThreadCount) = 0 Then
             ' The form is re-enabled before the modal message box, so the controls are ready once
             ' the message is dismissed.
             Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf EnableGUIDlg))
@@ -430,11 +429,15 @@ Public Class frmDGPulldownInTShed
     End Sub
 
     Private Sub ShowUserMsgDlg()
-        ShowUserMsg("DGPulldownInTShed has finished processing all files!")
+        If Me.DGPulldownBatch.GetErrorMsg IsNot Nothing Then
+            ShowUserMsg(Me.DGPulldownBatch.GetErrorMsg)
+        Else
+            ShowUserMsg("DGPulldownInTShed has finished processing all files!")
+        End If
     End Sub
 
     Private Sub HandlesSingleFileComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGPulldownBatch.SingleFileComplete
-        Me.ThreadCurrMedia += 1
+        Threading.Interlocked.Increment(Me.ThreadCurrMedia)
         Me.ProgressBar.Invoke(New MethodInvoker(AddressOf ProgressBarIncrementDlg))
     End Sub
 

@@ -176,7 +176,7 @@ Public Class frmFFMpegInTShed
             End If
 
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
 
         Finally
             f = Nothing
@@ -247,7 +247,7 @@ Public Class frmFFMpegInTShed
             End If
 
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
 
         Finally
             f = Nothing
@@ -263,6 +263,7 @@ Public Class frmFFMpegInTShed
 
             Dim Streams As String = My.Computer.FileSystem.ReadAllText(FileName)
             Dim bf As New BinaryFormatter
+            bf.Binder = New ProjectFileBinder
             Dim ms As New MemoryStream(Convert.FromBase64String(Streams))
 
             dt = DirectCast(bf.Deserialize(ms), DataTable)
@@ -290,6 +291,7 @@ Public Class frmFFMpegInTShed
                 Dim Data() As String
                 Dim Streams As String = My.Computer.FileSystem.ReadAllText(FileName)
                 Dim bf As New BinaryFormatter
+                bf.Binder = New ProjectFileBinder
                 Dim ms As New MemoryStream(Convert.FromBase64String(Streams))
                 Data = DirectCast(bf.Deserialize(ms), String())
                 txtDest.Text = Data(0)
@@ -439,8 +441,7 @@ Public Class frmFFMpegInTShed
     End Sub
 
     Private Sub HandlesProcessFilesComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles FFMpegBatch.ProcessFilesComplete
-        ThreadCount -= 1
-        If ThreadCount = 0 Then
+        If Threading.Interlocked.Decrement(ThreadCount) = 0 Then
             Me.Invoke(New MethodInvoker(AddressOf EnableGUIDlg))
             Me.Invoke(New MethodInvoker(AddressOf ShowUserMsgDlg))
         End If
@@ -453,11 +454,15 @@ Public Class frmFFMpegInTShed
     End Sub
 
     Private Sub ShowUserMsgDlg()
-        ShowUserMsg("FFMpegInTShed has finished processing all files!")
+        If FFMpegBatch.GetErrorMsg IsNot Nothing Then
+            ShowUserMsg(FFMpegBatch.GetErrorMsg)
+        Else
+            ShowUserMsg("FFMpegInTShed has finished processing all files!")
+        End If
     End Sub
 
     Private Sub HandlesSingleFileComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles FFMpegBatch.SingleFileComplete
-        ThreadCurrMedia += 1
+        Threading.Interlocked.Increment(ThreadCurrMedia)
         ProgressBar.Invoke(New MethodInvoker(AddressOf ProgressBarIncrement))
     End Sub
 

@@ -37,7 +37,7 @@ Public Class frmFFMpegInTShedArgs
     ''' <summary>
     ''' Call this, not ShowDialog, so the row, audio settings, options and extension are set before
     ''' Load runs. The dialog is modal, so the write-back below runs only after it closes. Task
-    ''' comes back as 1 single, 2 all, 3 cancel, or 0 if nothing was chosen.
+    ''' comes back as 1 single, 2 all, or 3 cancel, also when the window closed without a save.
     ''' </summary>
     Public Sub OpenMe(ByRef row As DataRow, ByRef Task As Integer, ByRef PerformOptions As Integer, ByVal ext As String)
         LocalRow = row
@@ -48,7 +48,9 @@ Public Class frmFFMpegInTShedArgs
         ShowDialog()
         row = LocalRow
         row.Item("Audio") = LocalAudio
-        Task = ConvertTaskToInteger()
+        ' Only a save sets DialogResult to OK. Closing without one, by "cancel" or the title bar,
+        ' gives 3.
+        Task = If(DialogResult = Windows.Forms.DialogResult.OK, ConvertTaskToInteger(), 3)
         LocalRow = Nothing
         LocalAudio = Nothing
     End Sub
@@ -189,10 +191,11 @@ Public Class frmFFMpegInTShedArgs
                 SaveAudioData()
                 ' Set before Close so FormClosing does not cancel the close.
                 AllowClose = True
+                DialogResult = Windows.Forms.DialogResult.OK
                 Close()
             Else
                 ShowUserMsg(msg)
-                AllowClose = False
+                InitAllowClose()
             End If
         Catch ex As Exception
             CriticalErrorHandler(ex.Message + " - SaveData")

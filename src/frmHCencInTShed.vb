@@ -197,9 +197,7 @@ Public Class frmHCencInTShed
     End Sub
 
     Private Sub HandlesProcessFilesComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles HCencBatch.ProcessFilesComplete
-        ThreadCount -= 1
-
-        If ThreadCount = 0 Then
+        If Threading.Interlocked.Decrement(ThreadCount) = 0 Then
             Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf EnableGUIDlg))
             Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf ShowUserMsgDlg))
         End If
@@ -212,11 +210,15 @@ Public Class frmHCencInTShed
     End Sub
 
     Private Sub ShowUserMsgDlg()
-        ShowUserMsg("HCencInTShed has finished processing all files!")
+        If HCencBatch.GetErrorMsg IsNot Nothing Then
+            ShowUserMsg(HCencBatch.GetErrorMsg)
+        Else
+            ShowUserMsg("HCencInTShed has finished processing all files!")
+        End If
     End Sub
 
     Private Sub HandlesSingleFileComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles HCencBatch.SingleFileComplete
-        ThreadCurrMedia += 1
+        Threading.Interlocked.Increment(ThreadCurrMedia)
         ProgressBar.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf ProgressBarIncrementDlg))
     End Sub
 
@@ -318,7 +320,7 @@ Public Class frmHCencInTShed
                 ShowUserMsg("The project has been saved!")
             End If
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
         Finally
             dlgSave = Nothing
         End Try
@@ -391,7 +393,7 @@ Public Class frmHCencInTShed
                 SetXMLTShedConfig("LastSaveLoc", Path.GetDirectoryName(SaveFile))
             End If
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
         Finally
             dlgOpen = Nothing
         End Try
@@ -412,6 +414,7 @@ Public Class frmHCencInTShed
         Try
             str = My.Computer.FileSystem.ReadAllText(FileName)
             bf = New BinaryFormatter
+            bf.Binder = New ProjectFileBinder
             stream = New IO.MemoryStream(Convert.FromBase64String(str))
             dt = DirectCast(bf.Deserialize(stream), DataTable)
             dv = dt.DefaultView
@@ -444,6 +447,7 @@ Public Class frmHCencInTShed
             If File.Exists(FileName) Then
                 str = My.Computer.FileSystem.ReadAllText(FileName)
                 bf = New BinaryFormatter
+                bf.Binder = New ProjectFileBinder
                 stream = New IO.MemoryStream(Convert.FromBase64String(str))
                 strNonDataItems = DirectCast(bf.Deserialize(stream), String())
 

@@ -181,7 +181,7 @@ Public Class frmMKVExtractInTShed
             End If
 
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
 
         Finally
             f = Nothing
@@ -254,7 +254,7 @@ Public Class frmMKVExtractInTShed
             End If
 
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
 
         Finally
             f = Nothing
@@ -273,6 +273,7 @@ Public Class frmMKVExtractInTShed
 
             Dim Streams As String = My.Computer.FileSystem.ReadAllText(FileName)
             Dim bf As New BinaryFormatter
+            bf.Binder = New ProjectFileBinder
             Dim ms As New MemoryStream(Convert.FromBase64String(Streams))
 
             dt = DirectCast(bf.Deserialize(ms), DataTable)
@@ -303,6 +304,7 @@ Public Class frmMKVExtractInTShed
                 Dim Data() As String
                 Dim Streams As String = My.Computer.FileSystem.ReadAllText(FileName)
                 Dim bf As New BinaryFormatter
+                bf.Binder = New ProjectFileBinder
                 Dim ms As New MemoryStream(Convert.FromBase64String(Streams))
                 Data = DirectCast(bf.Deserialize(ms), String())
                 txtDest.Text = Data(0)
@@ -513,8 +515,7 @@ Public Class frmMKVExtractInTShed
     End Sub
 
     Private Sub HandlesProcessFilesComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles MKVExtractBatch.ProcessFilesComplete
-        ThreadCount -= 1
-        If ThreadCount = 0 Then
+        If Threading.Interlocked.Decrement(ThreadCount) = 0 Then
             Me.Invoke(New MethodInvoker(AddressOf EnableGUIDlg))
             Me.Invoke(New MethodInvoker(AddressOf ShowUserMsgDlg))
         End If
@@ -527,11 +528,15 @@ Public Class frmMKVExtractInTShed
     End Sub
 
     Private Sub ShowUserMsgDlg()
-        ShowUserMsg("MKVExtractInTShed has finished processing all files!")
+        If MKVExtractBatch.GetErrorMsg IsNot Nothing Then
+            ShowUserMsg(MKVExtractBatch.GetErrorMsg)
+        Else
+            ShowUserMsg("MKVExtractInTShed has finished processing all files!")
+        End If
     End Sub
 
     Private Sub HandlesSingleFileComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles MKVExtractBatch.SingleFileComplete
-        ThreadCurrMedia += 1
+        Threading.Interlocked.Increment(ThreadCurrMedia)
         ProgressBar.Invoke(New MethodInvoker(AddressOf ProgressBarIncrementDlg))
     End Sub
 

@@ -32,7 +32,7 @@ Public Class frmMKVExtractInTShedArgs
 
     ''' <summary>
     ''' Shows the dialog modally and writes the choices back into row("MKV"). Task comes back as 1
-    ''' for single, 2 for all, 3 for cancel, or 0 when the form closed with no task chosen. Options
+    ''' for single, 2 for all, or 3 for cancel, also when the form closed without a save. Options
     ''' must be 1, 2 or 3, because LoadPerformTask and InitAllowClose only handle those values.
     ''' </summary>
     Public Overloads Sub OpenMe(ByRef row As DataRow, ByRef Task As Integer, _
@@ -47,8 +47,9 @@ Public Class frmMKVExtractInTShedArgs
         ' now on return, send back row containing video data and task
         row = LocalRow
         ' A form closed from ShowDialog is hidden, not disposed, so cbPerformTask still holds the
-        ' user's choice at this point.
-        Task = ConvertTaskToInteger()
+        ' user's choice at this point. Only a save sets DialogResult to OK. Closing without one, by
+        ' "cancel" or the title bar, gives 3.
+        Task = If(Me.DialogResult = Windows.Forms.DialogResult.OK, ConvertTaskToInteger(), 3)
         row("MKV") = LocalMKV
 
         '  now clean up locals
@@ -276,10 +277,11 @@ Public Class frmMKVExtractInTShedArgs
                 SaveMKVData()
                 ' This must be set before Close, or FormClosing cancels the close.
                 AllowClose = True
+                Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             Else
                 ShowUserMsg(msg)
-                AllowClose = False
+                InitAllowClose()
             End If
         Catch ex As Exception
             CriticalErrorHandler(ex.Message & " - SaveData")

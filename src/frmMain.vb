@@ -28,41 +28,48 @@ Public Class frmMain
         ' A new dialog is built on each click, so nothing on it carries over between openings.
         ' ShowDialog blocks the main window until it closes.
         TheSettings.ShowDialog()
+        TheSettings.Dispose()
     End Sub
 
     Private Sub msItemDGPulldown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msItemDGPulldown.Click
         Dim TheDGPulldown As New frmDGPulldownInTShed
 
         TheDGPulldown.ShowDialog()
+        TheDGPulldown.Dispose()
     End Sub
 
     Private Sub msItemHCenc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msItemHCenc.Click
         Dim TheHCenc As New frmHCencInTShed
 
         TheHCenc.ShowDialog()
+        TheHCenc.Dispose()
     End Sub
 
     Private Sub msItemQuenc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msItemQuenc.Click
         Dim TheQuenc As New frmQuencInTShed
 
         TheQuenc.ShowDialog()
+        TheQuenc.Dispose()
     End Sub
 
     Private Sub msItemMKVExtract_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msItemMKVExtract.Click
         Dim TheMKVExtract As New frmMKVExtractInTShed
 
         TheMKVExtract.ShowDialog()
+        TheMKVExtract.Dispose()
     End Sub
 
     Private Sub msItemTools_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msItemTools.Click
         Dim TheTools As New frmURLs
 
         TheTools.ShowDialog()
+        TheTools.Dispose()
     End Sub
 
     Private Sub msItemFFMpeg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msItemFFMpeg.Click
         Dim TheFFMpeg As New frmFFMpegInTShed
 
         TheFFMpeg.ShowDialog()
+        TheFFMpeg.Dispose()
     End Sub
 End Class

@@ -276,7 +276,7 @@ Public Class frmQuencInTShed
                 ShowUserMsg("The project has been saved!")
             End If
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
         Finally
             SaveFileDialog = Nothing
         End Try
@@ -326,7 +326,7 @@ Public Class frmQuencInTShed
                 SetXMLTShedConfig("LastSaveLoc", Path.GetDirectoryName(FileName))
             End If
         Catch ex As Exception
-            CriticalErrorHandler(ex.Message)
+            ShowUserMsg(ex.Message)
         Finally
             OpenFileDialog = Nothing
         End Try
@@ -352,6 +352,7 @@ Public Class frmQuencInTShed
             Base64String = My.Computer.FileSystem.ReadAllText(FileName)
             'create the binary formatter
             BinaryDataFormat = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            BinaryDataFormat.Binder = New ProjectFileBinder
 
             Base64ToDSStream = New System.IO.MemoryStream(Convert.FromBase64String(Base64String))
             dt = CType(BinaryDataFormat.Deserialize(Base64ToDSStream), DataTable)
@@ -505,7 +506,11 @@ Public Class frmQuencInTShed
         QuencBatch.DestroyInternalObjects()
     End Sub
     Private Sub ShowUserMsgDlg()
-        ShowUserMsg("QuencInTShed has finished processing all files!")
+        If QuencBatch.GetErrorMsg IsNot Nothing Then
+            ShowUserMsg(QuencBatch.GetErrorMsg)
+        Else
+            ShowUserMsg("QuencInTShed has finished processing all files!")
+        End If
     End Sub
 
     Private Sub HandlesSingleFileComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuencBatch.SingleFileComplete

@@ -38,10 +38,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub ANameNotInTheConfigThrowsTShedXMLsMessage()
-        Dim ex As Exception = Assert.Throws(Of Exception)(Sub() GetXMLTShedConfig("NoSuchTool", "default"))
-        Assert.EndsWith(" - GetTShedXMLFormTextValue", ex.Message)
-        Assert.Throws(Of Exception)(Sub() SetXMLTShedConfig("NoSuchTool", "x"))
+    Public Sub ANameNotInTheConfigGivesTheDefaultAndCanNotBeSet()
+        Using New ConfigBackup()
+            Assert.Equal("default", GetXMLFormText("FrmNoSuchForm", "default"))
+            Assert.Equal("default", GetXMLTShedConfig("NoSuchTool", "default"))
+            Assert.Equal("2", GetXMLFrmQuencInTShedConfig("NoSuchKey", "2"))
+            Assert.Equal("none", GetXMLFrmQuencInTShedArgs("NoSuchArg", "none"))
+            Assert.Equal("7", GetXMLFrmQuencInTShedArgs("NoSuchArg", 7))
+            Assert.True(GetXMLFrmQuencInTShedArgs("NoSuchArg", True))
+            ' An empty number or switch gives its default too, while empty text stays empty.
+            SetXMLFrmQuencInTShedArgs("VBR", "")
+            SetXMLFrmQuencInTShedArgs("GOP", "")
+            Assert.True(GetXMLFrmQuencInTShedArgs("VBR", True))
+            Assert.Equal("12", GetXMLFrmQuencInTShedArgs("GOP", 12))
+            Assert.Equal("", GetXMLFrmQuencInTShedArgs("GOP", "12"))
+
+            Dim ex As Exception = Assert.Throws(Of Exception)(Sub() SetXMLTShedConfig("NoSuchTool", "x"))
+            Assert.EndsWith(" - SetXMLTShedConfigValue", ex.Message)
+        End Using
     End Sub
 
     <Fact>

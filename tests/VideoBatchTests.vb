@@ -24,6 +24,11 @@ Public Class VideoBatchTests
                           " -gopsize 12 -maxbframes 2 -noqlb -aspectratio 4:3 -dc 10 -audiocodec ac3 -audiobitrate 192 -priority 3" &
                           " -mpeg2mux separate -auto -close -o """ & work.Item("clip.m2v") & """"}, LogLines("QuencInTShedLog.txt"))
             Assert.True(File.Exists(work.Item("clip.m2v")))
+
+            ' The same batch runs once more.
+            File.Delete(work.Item("clip.m2v"))
+            RunBatch(batch)
+            Assert.True(File.Exists(work.Item("clip.m2v")))
         End Using
     End Sub
 
@@ -108,6 +113,16 @@ Public Class VideoBatchTests
 
             Assert.Equal({"""" & Path.Combine(src, "clip.m2v") & """ -srcfps 23.976 -destfps 25 -bff -inplace"}, LogLines("DGPulldownInTShedLog.txt"))
             Assert.Equal("25/1", FrameRate(Path.Combine(src, "clip.m2v")))
+
+            ' The rates keep their decimal point where the culture writes a comma.
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                batch.SetDestFPS = 29.97
+                Assert.Contains(" -srcfps 23.976 -destfps 29.97 ", CallPrivate(batch, "GetCommandLine", DGPulldownRows(form, src).Rows(0)).ToString)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Using
     End Sub
 
@@ -152,6 +167,32 @@ Public Class VideoBatchTests
             Assert.Equal({"tracks """ & mkv & """ 1:""" & outName & "1.mpg"" 2:""" & outName & "2.ac3"""}, LogLines("MKVExtractInTShedLog.txt"))
             Assert.Equal("25/1", FrameRate(Path.Combine(work.Item("out"), "movie_Track1.mpg")))
             Assert.Equal("ac3", Run("ffprobe", "-v error -show_entries stream=codec_name -of csv=p=0 """ & Path.Combine(work.Item("out"), "movie_Track2.ac3") & """"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryBatchReportsAToolThatDoesNotStartAndFinishes()
+        Using work As New WorkFolder
+            Dim dt As New DataTable
+            dt.Columns.Add("PathAndFileName", GetType(String))
+            dt.Columns.Add("FileNameOnly", GetType(String))
+            dt.Columns.Add("Position", GetType(Integer))
+            dt.Columns.Add("AVS", GetType(AVSForQuenc))
+            dt.Columns.Add("MKV", GetType(MKVForMKVExtract))
+            dt.Columns.Add("Audio", GetType(AudioForFFMpeg))
+            dt.Rows.Add(work.Item("clip.avs"), "clip.avs", 0, New AVSForQuenc, New MKVForMKVExtract, New AudioForFFMpeg)
+            Dim missing As String = work.Item("no-such-tool.exe")
+
+            For Each batch As Object In New Object() {New ProcessQuencBatch With {.SetQuencLoc = missing},
+                                                      New ProcessHCencBatch With {.SetHCencLoc = missing, .SetDest = work.Dir},
+                                                      New ProcessDGPulldownBatch With {.SetQuencLoc = missing, .SetDest = work.Dir},
+                                                      New ProcessMKVExtractBatch With {.SetMKVExtractLoc = missing, .SetDest = work.Dir},
+                                                      New ProcessFFMpegBatch With {.SetMKVExtractLoc = missing, .SetDest = work.Dir}}
+                batch.SetDataTable = dt
+                batch.SetNbrOfThreads = 1
+                RunBatch(batch)
+                Assert.NotNull(batch.GetErrorMsg)
+            Next
         End Using
     End Sub
 

@@ -150,12 +150,12 @@ Public Class ListViewEx
                     Items.Insert(dragToItem.Index + 1, _itemDnD)
                 End If
             End If
-
+        Finally
+            ' This also runs on the early Return, so later moves without a press do nothing and
+            ' the insertion line is cleared.
             LineAfter = -1
             LineBefore = -1
             Invalidate()
-        Finally
-            ' This also runs on the early Return, so later moves without a press do nothing.
             _itemDnD = Nothing
             Cursor = Cursors.Default
         End Try
