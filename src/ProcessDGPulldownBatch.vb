@@ -330,7 +330,7 @@ Public Class ProcessDGPulldownBatch
     ''' <summary>
     ''' Holds the path of the executable started for each row.
     ''' </summary>
-    Public WriteOnly Property SetQuencLoc() As String
+    Public WriteOnly Property SetDGPulldownLoc() As String
         Set(ByVal Value As String)
             sDGPulldownLoc = Value
         End Set

@@ -326,7 +326,7 @@ Public Class ProcessFFMpegBatch
     ''' <summary>
     ''' Holds the path of the ffmpeg executable, stored in sFFMpegLoc.
     ''' </summary>
-    Public WriteOnly Property SetMKVExtractLoc() As String
+    Public WriteOnly Property SetFFMpegLoc() As String
         Set(ByVal Value As String)
             sFFMpegLoc = Value
         End Set

@@ -153,7 +153,7 @@ Public Class ProcessHCencBatch
 
         'Delcare local variables
         Dim sArgs As New StringBuilder
-        Dim ffprocess As Process
+        Dim myProcess As Process
         Dim sw As StreamWriter
 
         ' DecoyO serializes the appends, so workers never open the shared log at the same time.
@@ -175,19 +175,19 @@ Public Class ProcessHCencBatch
             ' Several workers add to this list at once, and List(Of T) is not thread-safe.
             SyncLock procList
                 'Create a new Process object for the specific file info - assign to one of the multiple threads
-                ffprocess = New Process
-                ffprocess.StartInfo.FileName = sHCencLoc
-                ffprocess.StartInfo.Arguments = sArgs.ToString
-                procList.Add(ffprocess)
+                myProcess = New Process
+                myProcess.StartInfo.FileName = sHCencLoc
+                myProcess.StartInfo.Arguments = sArgs.ToString
+                procList.Add(myProcess)
             End SyncLock
 
             'Start the process
-            ffprocess.Start()
+            myProcess.Start()
             'Tell process to wait for exit b4 re-setting it - this tells the function to wait on HCenc being done!
-            'By putting the WaitForExit before the "ffprocess = Nothing" is the key!!
-            ffprocess.WaitForExit()
+            'By putting the WaitForExit before the "myProcess = Nothing" is the key!!
+            myProcess.WaitForExit()
             'Now when encode is done, tie up remaining objects
-            ffprocess = Nothing
+            myProcess = Nothing
         Catch ex As Exception
             Throw New Exception(ex.Message & " - RunHCenc in Class")
         Finally
@@ -220,7 +220,7 @@ Public Class ProcessHCencBatch
     ''' </summary>
     Public Sub KillThreads()
         Dim iter As Integer
-        Dim ffprocess As Process
+        Dim myProcess As Process
 
         Try
             ThreadAbortedByUser = True
@@ -230,12 +230,12 @@ Public Class ProcessHCencBatch
             Next
             'Kill this set of processes. Be careful when I use THIS one
             For iter = 0 To procList.Count - 1
-                ffprocess = procList.Item(iter)
+                myProcess = procList.Item(iter)
                 ' A process that has not started or has just exited must not keep the others running.
                 Try
-                    If Not ffprocess Is Nothing Then
-                        If ffprocess.HasExited = False Then
-                            ffprocess.Kill()
+                    If Not myProcess Is Nothing Then
+                        If myProcess.HasExited = False Then
+                            myProcess.Kill()
                         End If
                     End If
                 Catch ex As Exception

@@ -16,7 +16,7 @@ Public Class frmDGPulldownInTShed
 
 #Region " Frm Load "
 
-    Private Sub frmDGPulldownBatchGui_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDGPulldownInTShed_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SetFrmMainText()
         LoadExtensions()
         InitDataTable()
@@ -66,7 +66,7 @@ Public Class frmDGPulldownInTShed
         SetLocation(enumWhatLoc.Dest)
     End Sub
 
-    Private Sub frmDGPulldownBatchGui_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmDGPulldownInTShed_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Cleanup(True) sets CloseMe before calling Close. The nested FormClosing then skips the
         ' prompt and the second cleanup.
         If Not CloseMe Then
@@ -250,7 +250,8 @@ Public Class frmDGPulldownInTShed
 
         Try
             ' This only checks that the text converts. The result is thrown away, and decimal text
-            ' such as 23.976 passes. InitQuencBatchProperties later reads the field with CDbl.
+            ' such as 23.976 passes. InitDGPulldownBatchProperties later reads the field with
+            ' CDbl.
             d = CInt(Me.txtSourceFPS.Text)
         Catch ex As Exception
             msg = "You must enter the Source FPS and it must be numeric"
@@ -323,8 +324,8 @@ Public Class frmDGPulldownInTShed
 
             NbrOfThreads = GetXMLTShedConfig("Processors", "1")
             ' Any Processors value other than "1" gives two workers, and a single file always
-            ' gives one. StartProject sets this before InitQuencBatchProperties passes it on, and
-            ' the completion handler counts down from it.
+            ' gives one. StartProject sets this before InitDGPulldownBatchProperties passes it on,
+            ' and the completion handler counts down from it.
             If NbrOfThreads = "1" Or dt.Rows.Count = 1 Then
                 Me.ThreadCount = 1
             Else
@@ -332,7 +333,7 @@ Public Class frmDGPulldownInTShed
             End If
 
             DGPulldownBatch = New ProcessDGPulldownBatch
-            InitQuencBatchProperties()
+            InitDGPulldownBatchProperties()
             DGPulldownBatch.ProcessFiles()
         Catch ex As Exception
             CriticalErrorHandler(ex.Message & "- StartProject")
@@ -392,10 +393,10 @@ Public Class frmDGPulldownInTShed
         Return bRows
     End Function
 
-    Private Sub InitQuencBatchProperties()
+    Private Sub InitDGPulldownBatchProperties()
         Me.DGPulldownBatch.SetDataTable = Me.dt
         Me.DGPulldownBatch.SetNbrOfThreads = Me.ThreadCount
-        Me.DGPulldownBatch.SetQuencLoc = GetXMLTShedConfig("DGPulldown", "")
+        Me.DGPulldownBatch.SetDGPulldownLoc = GetXMLTShedConfig("DGPulldown", "")
         Me.DGPulldownBatch.SetDest = Me.txtDest.Text
         Me.DGPulldownBatch.SetDestFPS = CDbl(Me.txtDestFPS.Text)
         Me.DGPulldownBatch.SetSource = Me.txtSource.Text

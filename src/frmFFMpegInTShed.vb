@@ -432,7 +432,7 @@ Public Class frmFFMpegInTShed
             FFMpegBatch.SetDataTable = dt
             FFMpegBatch.SetNbrOfThreads = ThreadCount
             FFMpegBatch.SetDest = Me.txtDest.Text
-            FFMpegBatch.SetMKVExtractLoc = GetXMLTShedConfig("FFMpeg", "")
+            FFMpegBatch.SetFFMpegLoc = GetXMLTShedConfig("FFMpeg", "")
             FFMpegBatch.ProcessFiles()
 
         Catch ex As Exception

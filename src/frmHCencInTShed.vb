@@ -627,13 +627,13 @@ Public Class frmHCencInTShed
     End Sub
 
     Private Sub Sort()
-        Dim avs As Integer
-        Dim Position As Integer
+        Dim i As Integer
+        Dim j As Integer
 
-        For avs = 0 To lstVwFiles.Items.Count() - 1
-            For Position = 0 To dt.Rows.Count() - 1
-                If lstVwFiles.Items(avs).Text = dt.Rows(Position).Item(1) Then
-                    dt.Rows(Position).Item(2) = avs
+        For i = 0 To lstVwFiles.Items.Count() - 1
+            For j = 0 To dt.Rows.Count() - 1
+                If lstVwFiles.Items(i).Text = dt.Rows(j).Item(1) Then
+                    dt.Rows(j).Item(2) = i
                     Exit For
                 End If
             Next

@@ -138,7 +138,7 @@ Public Class frmMKVExtractInTShed
 
             If (f.ShowDialog = Windows.Forms.DialogResult.OK) Then
                 DirName = f.SelectedPath.ToString
-                SetSourceLocation(DirName)
+                SetDestLocation(DirName)
                 SetXMLTShedConfig("LastSaveLoc", DirName)
             End If
 
@@ -150,7 +150,7 @@ Public Class frmMKVExtractInTShed
         End Try
     End Sub
 
-    Private Sub SetSourceLocation(ByVal DirName As String)
+    Private Sub SetDestLocation(ByVal DirName As String)
         txtDest.Text = DirName
     End Sub
 

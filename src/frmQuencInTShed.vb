@@ -17,7 +17,7 @@ Public Class frmQuencInTShed
     ' The functions and subs below were imported directly from the GUI class.
 
 #Region "GUI Form Loading"
-    Private Sub frmQuencFiles_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmQuencInTShed_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         SetFrmMainText()
         InitDataTable()
         SetMenuItemTemplates()
@@ -389,7 +389,7 @@ Public Class frmQuencInTShed
 #End Region
 
 #Region "Menu Entry For Loading A File"
-    Private Sub frmQuencFiles_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
+    Private Sub frmQuencInTShed_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         If CloseMe = False Then
             If btnCancel.Enabled = True Then
                 Dim UserQuery As Integer

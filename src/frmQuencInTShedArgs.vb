@@ -20,7 +20,7 @@ Public Class frmQuencInTShedArgs
 #Region "Event Handlers - Form"
     Private LocalAVS As AVSForQuenc
 
-    Private Sub frmQuencArgs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmQuencInTShedArgs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitialSettings()
 
     End Sub
@@ -53,14 +53,14 @@ Public Class frmQuencInTShedArgs
         InitTrellis()
         InitNumberOfPasses()
         InitExtreme()
-        GOPSize()
+        InitGOPSize()
         InitBFrames()
         InitInterlace()
         InitTFF()
         LoadDCPrecision()
         InitQLB()
         InitCustomMatrix()
-        GOPClosed()
+        InitGOPClosed()
         InitSceneDetection()
         InitAutoMaxBitrate()
         InitMaxBitrate()
@@ -115,7 +115,7 @@ Public Class frmQuencInTShedArgs
         chkExtreme.Checked = LocalAVS.Extreme
     End Sub
 
-    Private Sub GOPSize()
+    Private Sub InitGOPSize()
         txtGOPSize.Text = LocalAVS.GOPSize
     End Sub
 
@@ -139,7 +139,7 @@ Public Class frmQuencInTShedArgs
         txtCustMatrix.Text = LocalAVS.CustMatrix
     End Sub
 
-    Private Sub GOPClosed()
+    Private Sub InitGOPClosed()
         chkGOPClosed.Checked = LocalAVS.GopClosed
     End Sub
 
@@ -172,23 +172,23 @@ Public Class frmQuencInTShedArgs
         ' If the stored value matches no entry, this default is used. Here index 1 is MPEG-2; the
         ' other loaders fall back to 4:3, normal, 8, ac3 and 192. Matching is an exact string
         ' compare against the list.
-        Dim defalertindex As Integer = 1
+        Dim defaultindex As Integer = 1
         arr(0) = "MPEG-1"
         arr(1) = "MPEG-2"
 
         cbVideoCodec.Items.Clear()
         For i = 0 To arr.Length - 1
             cbVideoCodec.Items.Add(arr(i))
-            If LocalAVS.VideoCodec = arr(i) Then defalertindex = i
+            If LocalAVS.VideoCodec = arr(i) Then defaultindex = i
         Next i
-        cbVideoCodec.SelectedIndex = defalertindex
+        cbVideoCodec.SelectedIndex = defaultindex
 
     End Sub
 
     Private Sub LoadAspectRatio()
         Dim i As Integer
         Dim arr(3) As String
-        Dim defalertindex As Integer = 2
+        Dim defaultindex As Integer = 2
         arr(0) = "1:1"
         arr(1) = "2:21"
         arr(2) = "4:3"
@@ -197,16 +197,16 @@ Public Class frmQuencInTShedArgs
         cbAspect.Items.Clear()
         For i = 0 To arr.Length - 1
             cbAspect.Items.Add(arr(i))
-            If LocalAVS.AspectRatio = arr(i) Then defalertindex = i
+            If LocalAVS.AspectRatio = arr(i) Then defaultindex = i
         Next i
-        cbAspect.SelectedIndex = defalertindex
+        cbAspect.SelectedIndex = defaultindex
 
     End Sub
 
     Private Sub LoadPriority()
         Dim i As Integer
         Dim arr(5) As String
-        Dim defalertindex As Integer = 2
+        Dim defaultindex As Integer = 2
         arr(0) = "low"
         arr(1) = "below normal"
         arr(2) = "normal"
@@ -217,16 +217,16 @@ Public Class frmQuencInTShedArgs
         cbPriority.Items.Clear()
         For i = 0 To arr.Length - 1
             cbPriority.Items.Add(arr(i))
-            If LocalAVS.Priority = arr(i) Then defalertindex = i
+            If LocalAVS.Priority = arr(i) Then defaultindex = i
         Next i
-        cbPriority.SelectedIndex = defalertindex
+        cbPriority.SelectedIndex = defaultindex
 
     End Sub
 
     Private Sub LoadDCPrecision()
         Dim i As Integer
         Dim arr(3) As String
-        Dim defalertindex As Integer = 0
+        Dim defaultindex As Integer = 0
         arr(0) = "8"
         arr(1) = "9"
         arr(2) = "10"
@@ -235,16 +235,16 @@ Public Class frmQuencInTShedArgs
         cbDC.Items.Clear()
         For i = 0 To arr.Length - 1
             cbDC.Items.Add(arr(i))
-            If LocalAVS.DCP = arr(i) Then defalertindex = i
+            If LocalAVS.DCP = arr(i) Then defaultindex = i
         Next i
-        cbDC.SelectedIndex = defalertindex
+        cbDC.SelectedIndex = defaultindex
 
     End Sub
 
     Private Sub LoadAudioCodec()
         Dim i As Integer
         Dim arr(3) As String
-        Dim defalertindex As Integer = 0
+        Dim defaultindex As Integer = 0
         arr(0) = "ac3"
         arr(1) = "aac"
         arr(2) = "mp2"
@@ -253,16 +253,16 @@ Public Class frmQuencInTShedArgs
         cbAudio.Items.Clear()
         For i = 0 To arr.Length - 1
             cbAudio.Items.Add(arr(i))
-            If LocalAVS.AudioCodec = arr(i) Then defalertindex = i
+            If LocalAVS.AudioCodec = arr(i) Then defaultindex = i
         Next i
-        cbAudio.SelectedIndex = defalertindex
+        cbAudio.SelectedIndex = defaultindex
 
     End Sub
 
     Private Sub LoadAudioBitrate()
         Dim i As Integer
         Dim arr(7) As String
-        Dim defalertindex As Integer = 4
+        Dim defaultindex As Integer = 4
         arr(0) = "64"
         arr(1) = "96"
         arr(2) = "128"
@@ -275,9 +275,9 @@ Public Class frmQuencInTShedArgs
         cbAudioBitrate.Items.Clear()
         For i = 0 To arr.Length - 1
             cbAudioBitrate.Items.Add(arr(i))
-            If LocalAVS.AudioBitrate = arr(i) Then defalertindex = i
+            If LocalAVS.AudioBitrate = arr(i) Then defaultindex = i
         Next i
-        cbAudioBitrate.SelectedIndex = defalertindex
+        cbAudioBitrate.SelectedIndex = defaultindex
 
     End Sub
 #End Region

@@ -8,7 +8,7 @@ Public Class frmTShedSettings
 
 #Region " Form Constructor "
 
-    Private Sub frmQuencBatchGuiSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTShedSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadApplications()
         LoadNbrOfProcessors()
     End Sub

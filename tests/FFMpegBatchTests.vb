@@ -26,7 +26,7 @@ Public Class FFMpegBatchTests
             batch.SetDataTable = CType(GetPrivate(form, "dt"), DataTable)
             batch.SetNbrOfThreads = 1
             batch.SetDest = work.Item("out")
-            batch.SetMKVExtractLoc = Stub("ffmpeg.exe")
+            batch.SetFFMpegLoc = Stub("ffmpeg.exe")
             RunBatch(batch)
 
             Assert.Equal({"-i """ & wav & """ -acodec ac3 -ab 128K -ar 48000 -ac 2 -y """ & work.Item("out") & "\voice.ac3""",

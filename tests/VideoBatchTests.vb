@@ -90,7 +90,7 @@ Public Class VideoBatchTests
             Dim batch As New ProcessDGPulldownBatch
             batch.SetDataTable = DGPulldownRows(form, src)
             batch.SetNbrOfThreads = 1
-            batch.SetQuencLoc = Stub("DGPulldown.exe")
+            batch.SetDGPulldownLoc = Stub("DGPulldown.exe")
             batch.SetDest = work.Dir
             batch.SetSourceFPS = 23.976
             batch.SetDestFPS = 29.97
@@ -105,7 +105,7 @@ Public Class VideoBatchTests
             batch = New ProcessDGPulldownBatch
             batch.SetDataTable = DGPulldownRows(form, src)
             batch.SetNbrOfThreads = 1
-            batch.SetQuencLoc = Stub("DGPulldown.exe")
+            batch.SetDGPulldownLoc = Stub("DGPulldown.exe")
             batch.SetSourceFPS = 23.976
             batch.SetDestFPS = 25
             batch.SetInPlace = True
@@ -185,9 +185,9 @@ Public Class VideoBatchTests
 
             For Each batch As Object In New Object() {New ProcessQuencBatch With {.SetQuencLoc = missing},
                                                       New ProcessHCencBatch With {.SetHCencLoc = missing, .SetDest = work.Dir},
-                                                      New ProcessDGPulldownBatch With {.SetQuencLoc = missing, .SetDest = work.Dir},
+                                                      New ProcessDGPulldownBatch With {.SetDGPulldownLoc = missing, .SetDest = work.Dir},
                                                       New ProcessMKVExtractBatch With {.SetMKVExtractLoc = missing, .SetDest = work.Dir},
-                                                      New ProcessFFMpegBatch With {.SetMKVExtractLoc = missing, .SetDest = work.Dir}}
+                                                      New ProcessFFMpegBatch With {.SetFFMpegLoc = missing, .SetDest = work.Dir}}
                 batch.SetDataTable = dt
                 batch.SetNbrOfThreads = 1
                 RunBatch(batch)
