@@ -198,10 +198,8 @@ Public Class ProcessHCencBatch
     Private Function GetCommandLine(ByVal CurrRow As DataRowView) As StringBuilder
         'Declare local variables
         Dim sbCmdLine As New StringBuilder
-        Dim FileToBeEncoded As String
         Dim OutPutFileName As String
         Dim fnOnly As String
-        FileToBeEncoded = CType(CurrRow.Item("PathAndFileName"), String)
         fnOnly = CType(CurrRow.Item("FileNameOnly"), String)
         ' Drops the last four characters: "clip.avi" becomes sDest\clip.m2v, "clip.mpeg" becomes
         ' clip..m2v, and a name shorter than four characters throws.

@@ -117,7 +117,7 @@ Public Class frmDGPulldownInTShed
 
             Result = FolderBrowserDlg.ShowDialog()
             If Result = DialogResult.OK Then
-                dirname = FolderBrowserDlg.SelectedPath.ToString
+                dirname = FolderBrowserDlg.SelectedPath
 
                 Select Case AppID
                     Case enumWhatLoc.Source

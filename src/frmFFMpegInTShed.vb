@@ -72,9 +72,9 @@ Public Class frmFFMpegInTShed
             For Each file As String In (DirectCast(e.Data.GetData(DataFormats.FileDrop), Array))
                 Ext = Path.GetExtension(file).ToLower
                 If Array.IndexOf(MediaTypes, "*" & Ext) >= 0 Then
-                    If CheckForDupes(Path.GetFileName(file.ToString)) = True Then
-                        AddListViewItems(file.ToString, Path.GetFileName(file.ToString), Position)
-                        Dim row As DataRow = AddNewDataRow(file.ToString, Path.GetFileName(file.ToString), Position)
+                    If CheckForDupes(Path.GetFileName(file)) = True Then
+                        AddListViewItems(file, Path.GetFileName(file), Position)
+                        Dim row As DataRow = AddNewDataRow(file, Path.GetFileName(file), Position)
                         If OpenFrom = 2 Then
                             InitAudioFileWithGlobalData(row, Ext)
                         Else
@@ -84,7 +84,7 @@ Public Class frmFFMpegInTShed
                         End If
 
                         row = Nothing
-                        FileForDirectory = file.ToString
+                        FileForDirectory = file
                         Position += 1
                     End If
                 End If
@@ -136,7 +136,7 @@ Public Class frmFFMpegInTShed
             End If
 
             If (f.ShowDialog = Windows.Forms.DialogResult.OK) Then
-                DirName = f.SelectedPath.ToString
+                DirName = f.SelectedPath
                 txtDest.Text = DirName
                 SetXMLTShedConfig("LastSaveLoc", DirName)
             End If

@@ -149,14 +149,11 @@ Public Class frmFFMpegInTShedArgs
         ' choices.
         Select Case LocalOptions
             Case 1
-                Dim A0 As String() = {"single", "all"}
-                Data = A0
+                Data = {"single", "all"}
             Case 2
-                Dim A0 As String() = {"single", "cancel"}
-                Data = A0
+                Data = {"single", "cancel"}
             Case 3
-                Dim A0 As String() = {"single"}
-                Data = A0
+                Data = {"single"}
         End Select
         For i = 0 To Data.Length - 1
             cbPerformTask.Items.Add(Data(i))
@@ -327,9 +324,7 @@ Public Class frmFFMpegInTShedArgs
     ''' The strings must match the ones in LoadPerformTask and btnPerformTask_Click.
     ''' </summary>
     Private Function ConvertTaskToInteger() As Integer
-        Dim X As String
-        X = cbPerformTask.Text
-        Select Case X
+        Select Case cbPerformTask.Text
             Case "single"
                 Return 1
             Case "all"

@@ -112,7 +112,7 @@ Public Class frmHCencInTShed
             fileName = txtINI.Text
 
             'Indicates an error somewhere
-            output = File.ReadAllText(fileName).ToString
+            output = File.ReadAllText(fileName)
             If output = "" Then
                 msg = "You have submitted an invalid INI file.  Please check the file and re-submit."
                 Return False
@@ -234,11 +234,11 @@ Public Class frmHCencInTShed
 
         For Each strFile In CType(e.Data.GetData(DataFormats.FileDrop), Array)
             If (strFile.EndsWith(".avs") Or strFile.EndsWith("AVS")) _
-                   AndAlso CheckForDupes(Path.GetFileName(strFile.ToString())) Then
+                   AndAlso CheckForDupes(Path.GetFileName(strFile)) Then
 
-                AddListViewItems(strFile.ToString, Path.GetFileName(strFile.ToString), Position)
-                AddNewDataRow(strFile.ToString, Path.GetFileName(strFile.ToString), Position)
-                PathAndFileName = strFile.ToString
+                AddListViewItems(strFile, Path.GetFileName(strFile), Position)
+                AddNewDataRow(strFile, Path.GetFileName(strFile), Position)
+                PathAndFileName = strFile
                 Position += 1
             End If
         Next
@@ -547,7 +547,7 @@ Public Class frmHCencInTShed
             If SaveLoc <> "" Then dlgOpen.SelectedPath = SaveLoc
 
             If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                dest = dlgOpen.SelectedPath.ToString
+                dest = dlgOpen.SelectedPath
                 txtDest.Text = dest
                 SetXMLTShedConfig("LastSaveLoc", dest)
             End If

@@ -64,9 +64,9 @@ Public Class frmMKVExtractInTShed
 
             For Each file As String In (DirectCast(e.Data.GetData(DataFormats.FileDrop), Array))
                 If file.EndsWith(".mkv") = True Or file.EndsWith(".MKV") = True Then
-                    If CheckForDupes(Path.GetFileName(file.ToString)) = True Then
-                        AddListViewItems(file.ToString, Path.GetFileName(file.ToString), Position)
-                        Dim row As DataRow = AddNewDataRow(file.ToString, Path.GetFileName(file.ToString), Position)
+                    If CheckForDupes(Path.GetFileName(file)) = True Then
+                        AddListViewItems(file, Path.GetFileName(file), Position)
+                        Dim row As DataRow = AddNewDataRow(file, Path.GetFileName(file), Position)
                         If OpenFrom = 2 Then
                             InitMKVFFileWithGlobalData(row)
                         Else
@@ -76,7 +76,7 @@ Public Class frmMKVExtractInTShed
                         End If
 
                         row = Nothing
-                        FileForDirectory = file.ToString
+                        FileForDirectory = file
                         Position += 1
                     End If
                 End If
@@ -137,7 +137,7 @@ Public Class frmMKVExtractInTShed
             End If
 
             If (f.ShowDialog = Windows.Forms.DialogResult.OK) Then
-                DirName = f.SelectedPath.ToString
+                DirName = f.SelectedPath
                 SetDestLocation(DirName)
                 SetXMLTShedConfig("LastSaveLoc", DirName)
             End If
@@ -318,7 +318,6 @@ Public Class frmMKVExtractInTShed
 
     Private Sub lstVwFiles_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstVwFiles.DoubleClick
 
-        Dim SelectedItem As New ListViewItem
         With lstVwFiles
 
             If lstVwFiles.SelectedIndices.Count = 1 Then
@@ -329,7 +328,6 @@ Public Class frmMKVExtractInTShed
 
     Private Sub OpenFrmMKVExtractArgs(ByVal Task As Integer, ByVal PerformOptions As Integer)
         Dim f As New frmMKVExtractInTShedArgs
-        Dim item As Integer = CInt(lstVwFiles.SelectedIndices.Item(0).ToString)
         Dim row As DataRow = GetDataRow()
         f.OpenMe(row, Task, PerformOptions)
         row = Nothing

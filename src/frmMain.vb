@@ -7,8 +7,6 @@ Option Infer Off
 ''' </summary>
 Public Class frmMain
 
-    Dim Config As New TShedXML
-
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Runs at load so the title from the settings file replaces the designer text "frmMain"
         ' before the window is first shown.

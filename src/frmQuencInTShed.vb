@@ -82,10 +82,10 @@ Public Class frmQuencInTShed
         Dim LastSaveLoc As String
         For Each FileName In CType(e.Data.GetData(DataFormats.FileDrop), Array)
             If FileName.EndsWith(".avs") Or FileName.EndsWith(".AVS") Then
-                If CheckForDupes(Path.GetFileName(FileName.ToString)) Then
-                    AddListViewItems(FileName.ToString, Path.GetFileName(FileName.ToString), Position)
-                    AddNewDataRow(FileName.ToString, Path.GetFileName(FileName.ToString), Position)
-                    LastSaveLoc = FileName.ToString
+                If CheckForDupes(Path.GetFileName(FileName)) Then
+                    AddListViewItems(FileName, Path.GetFileName(FileName), Position)
+                    AddNewDataRow(FileName, Path.GetFileName(FileName), Position)
+                    LastSaveLoc = FileName
                     Position = Position + 1
                 End If
             End If
@@ -170,7 +170,6 @@ Public Class frmQuencInTShed
 
 #Region "Open AVS Output Settings And Preview GUI"
     Private Sub lstVwFiles_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lstVwFiles.DoubleClick
-        Dim lvi As New ListViewItem
         With lstVwFiles
             If .SelectedIndices.Count = 1 Then
                 OpenFrmQuencArgs()
@@ -182,7 +181,7 @@ Public Class frmQuencInTShed
         Dim SelectedItem As Integer
         Dim frmQi As New frmQuencInTShedArgs
         Dim row As DataRow
-        SelectedItem = CInt(lstVwFiles.SelectedIndices(0).ToString)
+        SelectedItem = lstVwFiles.SelectedIndices(0)
         'GetDataRow() is overloaded. Passing a string as an arg finds the data row by index
         '0 for AVS, passing no args finds the selected row based on the text for the first
         'column

@@ -306,18 +306,15 @@ Public Class frmQuencInTShedArgs
         Dim defaultindex As Integer = 4
         Dim arr() As String = Nothing
         Dim currentvideo As String = cbVideoCodec.Text
-        Dim arrs As String()
         cbMux.Items.Clear()
 
         ' cbVideoCodec is a DropDownList holding only these two entries, so one of the cases
         ' always assigns arr.
         Select Case currentvideo
             Case "MPEG-1"
-                arrs = New String(4) {"vcd", "system", "novideo", "noaudio", "separate"}
-                arr = arrs
+                arr = New String(4) {"vcd", "system", "novideo", "noaudio", "separate"}
             Case "MPEG-2"
-                arrs = New String(4) {"dvd", "svcd", "novideo", "noaudio", "separate"}
-                arr = arrs
+                arr = New String(4) {"dvd", "svcd", "novideo", "noaudio", "separate"}
         End Select
 
         For i = 0 To arr.Length - 1
@@ -487,7 +484,7 @@ Public Class frmQuencInTShedArgs
         Dim sfd As New SaveFileDialog
         Try
             Dim lastpath As String = GetLastSaveLoc()
-            Dim destnfile As String = CStr(txtDestFile.Text)
+            Dim destnfile As String = txtDestFile.Text
 
             sfd.InitialDirectory = lastpath
             ' The filter set is picked from the last three characters of the current destination.
@@ -520,7 +517,7 @@ Public Class frmQuencInTShedArgs
     Private Sub SetCustMatrixFile()
         Dim ofd As New OpenFileDialog
         Try
-            Dim lastpath As String = CStr(GetLastSaveLoc())
+            Dim lastpath As String = GetLastSaveLoc()
 
             ofd.InitialDirectory = lastpath
             ofd.Filter = GetDialogFilter("multi1")
@@ -825,8 +822,6 @@ Public Class frmQuencInTShedArgs
     ''' enabled. Callers run CheckMPEG2 after this.
     ''' </summary>
     Private Sub ChangeGroupStatus(ByVal AudioEnabled As Boolean, ByVal VideoEnabled As Boolean)
-        Dim currentvideo As String = cbVideoCodec.Text
-
         GB3.Enabled = VideoEnabled
         GB4.Enabled = VideoEnabled
         GB5.Enabled = VideoEnabled
