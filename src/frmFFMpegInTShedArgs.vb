@@ -7,7 +7,7 @@ Public Class frmFFMpegInTShedArgs
     Private UserInitiated As Boolean
     Private AllowClose As Boolean
 
-#Region "D: Form Events"
+#Region "Form Events"
     Private Sub frmFFMpegInTShedArgs_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         UserInitiated = False
 
@@ -32,7 +32,7 @@ Public Class frmFFMpegInTShedArgs
     End Sub
 #End Region
 
-#Region "D: Public Functions"
+#Region "Public Functions"
 
     ''' <summary>
     ''' Call this, not ShowDialog, so the row, audio settings, options and extension are set before
@@ -56,7 +56,7 @@ Public Class frmFFMpegInTShedArgs
     End Sub
 #End Region
 
-#Region "D: Load Form Options and Default Data"
+#Region "Load Form Options and Default Data"
     Private Sub LoadFile()
         lblCurrFile.Text = CStr(LocalRow.Item("FileNameOnly"))
     End Sub
@@ -172,7 +172,7 @@ Public Class frmFFMpegInTShedArgs
     End Sub
 #End Region
 
-#Region "D: Save Data"
+#Region "Save Data"
     Private Sub btnPerformTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPerformTask.Click
         If cbPerformTask.Text = "cancel" Then
             Cancel()
@@ -199,7 +199,7 @@ Public Class frmFFMpegInTShedArgs
         End Try
     End Sub
 
-#Region "D: Verify Ranges"
+#Region "Verify Ranges"
     Private Function IsValid(ByRef msg As String) As Boolean
         If Not PerformTaskIsValid(msg) Then Return False
         If Not MapIsValid(msg) Then Return False
@@ -232,7 +232,7 @@ Public Class frmFFMpegInTShedArgs
     End Function
 #End Region
 
-#Region "D: Save Data"
+#Region "Save Data"
     Private Sub SaveAudioData()
         SaveAudioCodec()
         SaveAudioBitrate()
@@ -294,7 +294,7 @@ Public Class frmFFMpegInTShedArgs
 #End Region
 #End Region
 
-#Region "D: Verify Close"
+#Region "Verify Close"
     Private Sub frmFFMpegInTShedArgs_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' While AllowClose is False this also blocks the title-bar close button, so the user has
         ' to pick a task.
@@ -336,7 +336,7 @@ Public Class frmFFMpegInTShedArgs
     End Function
 #End Region
 
-#Region "D: Common Error Handlers"
+#Region "Common Error Handlers"
     ''' <summary>
     ''' End stops the whole application right after the message.
     ''' </summary>

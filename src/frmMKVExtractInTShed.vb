@@ -386,7 +386,7 @@ Public Class frmMKVExtractInTShed
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Dim i As Integer = CInt(MsgBox("Cancel the current project?", MsgBoxStyle.YesNo, Me.Text))
 
-        If i = 6 Then
+        If i = MsgBoxResult.Yes Then
             Cleanup(False)
             EnableGUI(True)
         End If
@@ -439,7 +439,7 @@ Public Class frmMKVExtractInTShed
             If Me.btnCancel.Enabled = True Then
                 Dim i As Integer = CInt(MsgBox("Cancel the current project?", MsgBoxStyle.YesNo, Me.Text))
 
-                If i = 6 Then
+                If i = MsgBoxResult.Yes Then
                     Cleanup(True)
                 Else
                     e.Cancel = True
@@ -457,7 +457,7 @@ Public Class frmMKVExtractInTShed
         If DestIsValid(msg) Then
             If MkvExtractLoc <> "" Then
                 Dim i As Integer = CInt(MsgBox("Start processing files?", MsgBoxStyle.YesNo, Me.Text))
-                If i = 6 Then
+                If i = MsgBoxResult.Yes Then
                     StartProject()
                 End If
             Else

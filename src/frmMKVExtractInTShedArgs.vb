@@ -247,7 +247,7 @@ Public Class frmMKVExtractInTShedArgs
     ''' </summary>
     Private Sub frmMKVExtractInTShedArgs_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If AllowClose = False Then
-            e.Cancel = 1
+            e.Cancel = True
         End If
     End Sub
 
