@@ -14,12 +14,11 @@ Public Class FFMpegBatchTests
                 "-map 0 -map 1 -map 2 -c:v mpeg2video -c:a mp2 """ & mkv & """")
             Directory.CreateDirectory(work.Item("out"))
             CallPrivate(form, "InitDataTable")
-            Dim ext As String
-            For Each media As String In {wav, mkv}
-                ext = Path.GetExtension(media)
-                Dim row As DataRow = CType(CallPrivate(form, "AddNewDataRow", media, Path.GetFileName(media), 0), DataRow)
+            Dim media As String() = {wav, mkv}
+            For position As Integer = 0 To media.Length - 1
+                Dim row As DataRow = CType(CallPrivate(form, "AddNewDataRow", media(position), Path.GetFileName(media(position)), position), DataRow)
                 row("Audio") = New AudioForFFMpeg With {.AudioCodec = "ac3", .AudioBitrate = "128K", .AudioSamplingFreq = "48000",
-                                                        .AudioChannels = "2", .DualAudioMap = "0:2", .Extension = ext}
+                                                        .AudioChannels = "2", .DualAudioMap = "0:2", .Extension = Path.GetExtension(media(position))}
             Next
 
             Dim batch As New ProcessFFMpegBatch
